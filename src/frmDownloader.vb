@@ -64,12 +64,13 @@ Public Class frmDownloader
 
         Try
             Dim FILE_NAME As String = Application.StartupPath + "\software.txt"
-            Dim objReader As New System.IO.StreamReader(FILE_NAME)
+            Using objReader As New System.IO.StreamReader(FILE_NAME)
 
 
-            Do While objReader.Peek() <> -1
-                TextLine += objReader.ReadLine()
-            Loop
+                Do While objReader.Peek() <> -1
+                    TextLine += objReader.ReadLine()
+                Loop
+            End Using
             txtsoftware.Text = TextLine
 
         Catch ex As Exception

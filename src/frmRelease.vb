@@ -23,7 +23,8 @@ Public Class frmRelease
             GetExtractFiles()
             GetProductName()
         Catch ex As Exception
-
+            MessageBox.Show("Update failed: " & ex.Message)
+            Me.Close()
         End Try
     End Sub
 
@@ -76,11 +77,9 @@ Public Class frmRelease
             sw.WriteLine("""%~dp0\Tool\WinRAR.exe"" x -o+ " & str & " ""%~dp0\""")
 
         End Using
-        ' Process.Start does not wait. Extraction must finish within the 4 s before Temp.bat is
-        ' deleted.
+        ' WaitForExit lets the extraction finish before Temp.bat is deleted and rewritten.
         Thread.Sleep(2000)
-        Process.Start(Application.StartupPath & "\" & "Temp.bat")
-        Thread.Sleep(4000)
+        Process.Start(Application.StartupPath & "\" & "Temp.bat").WaitForExit()
         Kill(Application.StartupPath & "\" & "Temp.bat")
         Err.Clear()
 
@@ -123,7 +122,7 @@ Public Class frmRelease
             ProductNameFileWithPath = QuoteBatchArgument(ProductNameFile)
 
 
-            ProductNameFileOldNameWithPath = Replace(FilePathName, "rar", "exe")
+            ProductNameFileOldNameWithPath = Path.ChangeExtension(FilePathName, "exe")
             ProductNameFileOldNameWithPath = QuoteBatchArgument(ProductNameFileOldNameWithPath)
 
             ProductNameFileOldNewNameWithPath = Application.StartupPath & "\" & txtProductName.Text & ".exe"

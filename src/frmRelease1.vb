@@ -13,8 +13,8 @@ Public Class frmRelease1
         ' temp.txt must exist in the startup folder. It is read before the Try, so a missing file
         ' is not reported through the message box below.
         oldAppExe = System.IO.File.ReadAllText(tempExePath).Trim()
-        ' The check is case-sensitive: "MyApp" becomes "MyApp.exe".
-        If Not oldAppExe.EndsWith(".exe") Then oldAppExe &= ".exe"
+        ' The check ignores case: "MyApp" becomes "MyApp.exe", and "MyApp.EXE" stays.
+        If Not oldAppExe.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then oldAppExe &= ".exe"
 
         Dim softAppExe As String = Application.StartupPath & "\software.txt"
         Dim newExe As String
@@ -134,7 +134,7 @@ Public Class frmRelease1
 
         Dim oldAppExe As String
         oldAppExe = System.IO.File.ReadAllText(tempExePath).Trim()
-        If Not oldAppExe.EndsWith(".exe") Then oldAppExe &= ".exe"
+        If Not oldAppExe.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then oldAppExe &= ".exe"
 
         Dim softAppExe As String = Application.StartupPath & "\software.txt"
         Dim newExe As String

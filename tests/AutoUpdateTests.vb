@@ -71,9 +71,6 @@ Public Class AutoUpdateTests
 
     ''' <summary>Starts frmDownloader with software.txt naming Product; returns its message, if any.</summary>
     Private Shared Function StartDownloader(ByVal Product As String, ByVal Downloader As Form) As String
-        ' An earlier frmDownloader_Load left its reader of software.txt open; its finalizer closes it.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
         File.WriteAllText(Beside("software.txt"), Product)
         Return MessageDuring(AddressOf Downloader.Show)
     End Function
@@ -110,6 +107,15 @@ Public Class AutoUpdateTests
         Assert.Contains("del ""OldApp.exe""", Lines)
         Assert.Contains("rename ""mandi.exe"" ""OldApp.exe""", Lines)
         Assert.Contains("start """" ""OldApp.exe""", Lines)
+    End Sub
+
+    <Fact>
+    Public Sub OlderFinishScreen_ReportsAFailedUpdateAndCloses()
+        File.Delete(Beside("temp.txt"))
+        Dim Finish As New frmRelease()
+
+        Assert.StartsWith("Update failed: ", MessageDuring(AddressOf Finish.Show))
+        Assert.True(Finish.IsDisposed)
     End Sub
 
     <Fact>
