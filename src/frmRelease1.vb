@@ -4,21 +4,21 @@ Imports System.Diagnostics
 Public Class frmRelease1
     Private Sub cmdFinish_Click(sender As Object, e As EventArgs) Handles cmdFinish.Click
         ' Paths
-        Dim winrarPathPath As String = Application.StartupPath & GetRARFileName()
-        Dim newExeName As String = Application.StartupPath & "\Tool\WinRAR.exe"
-        Dim tempExePath As String = Application.StartupPath & "\temp.txt"
-        Dim targetExePath As String = Application.StartupPath & "\update.bat"
+        Dim rarFilePath As String = Application.StartupPath & GetRARFileName()
+        Dim winrarPath As String = Application.StartupPath & "\Tool\WinRAR.exe"
+        Dim tempTxtPath As String = Application.StartupPath & "\temp.txt"
+        Dim updateBatPath As String = Application.StartupPath & "\update.bat"
 
         Dim oldAppExe As String
         ' temp.txt must exist in the startup folder. It is read before the Try, so a missing file
         ' is not reported through the message box below.
-        oldAppExe = System.IO.File.ReadAllText(tempExePath).Trim()
+        oldAppExe = System.IO.File.ReadAllText(tempTxtPath).Trim()
         ' The check ignores case: "MyApp" becomes "MyApp.exe", and "MyApp.EXE" stays.
         If Not oldAppExe.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then oldAppExe &= ".exe"
 
-        Dim softAppExe As String = Application.StartupPath & "\software.txt"
+        Dim softwareTxtPath As String = Application.StartupPath & "\software.txt"
         Dim newExe As String
-        newExe = System.IO.File.ReadAllText(softAppExe).Trim()
+        newExe = System.IO.File.ReadAllText(softwareTxtPath).Trim()
         If Not newExe.EndsWith(".exe") Then newExe &= ".exe"
         Try
             ' Build the batch script
@@ -32,7 +32,7 @@ Public Class frmRelease1
             updateScript.AppendLine("echo Starting update > log.txt")
             ' x extracts and -o+ overwrites without prompting. No prompt could be answered,
             ' because the window is hidden.
-            updateScript.AppendLine("""" & newExeName & """ x -o+ """ & winrarPathPath & """ >> log.txt")
+            updateScript.AppendLine("""" & winrarPath & """ x -o+ """ & rarFilePath & """ >> log.txt")
             ' Stops before taskkill, so a failed extraction leaves the running program in place
             ' and log.txt on disk.
             updateScript.AppendLine("if %ERRORLEVEL% NEQ 0 (")
@@ -70,11 +70,11 @@ Public Class frmRelease1
             ' The script deletes itself last, because nothing after this line can still be read.
             updateScript.AppendLine("del update.bat")
             ' Save and run the script
-            System.IO.File.WriteAllText(targetExePath, updateScript.ToString())
+            System.IO.File.WriteAllText(updateBatPath, updateScript.ToString())
 
             ' UseShellExecute must be False for CreateNoWindow to take effect.
             Dim updaterProcess As New ProcessStartInfo() With {
-            .FileName = targetExePath,
+            .FileName = updateBatPath,
             .WindowStyle = ProcessWindowStyle.Hidden,
             .CreateNoWindow = True,
             .UseShellExecute = False
@@ -104,8 +104,8 @@ Public Class frmRelease1
         If Not System.IO.File.Exists(shortcutPath) Then
             Try
                 ' Create a new Shell Link
-                Dim CLSID_WshShortcut As Guid = New Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8")
-                Dim shell As IWshRuntimeLibrary.WshShell = CType(System.Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(CLSID_WshShortcut)), IWshRuntimeLibrary.WshShell)
+                Dim CLSID_WshShell As Guid = New Guid("72C24DD5-D70A-438B-8A42-98424B88AFB8")
+                Dim shell As IWshRuntimeLibrary.WshShell = CType(System.Activator.CreateInstance(System.Runtime.InteropServices.Marshal.GetTypeFromCLSID(CLSID_WshShell)), IWshRuntimeLibrary.WshShell)
                 Dim shortcut As IWshRuntimeLibrary.WshShortcut = CType(shell.CreateShortcut(shortcutPath), IWshRuntimeLibrary.WshShortcut)
 
                 ' Set shortcut properties
@@ -127,35 +127,35 @@ Public Class frmRelease1
     Function old_code()
 
         ' Paths
-        Dim winrarPathPath As String = Application.StartupPath & GetRARFileName()
-        Dim newExeName As String = Application.StartupPath & "\Tool\WinRAR.exe"
-        Dim tempExePath As String = Application.StartupPath & "\temp.txt"
-        Dim targetExePath As String = Application.StartupPath & "\update.bat"
+        Dim rarFilePath As String = Application.StartupPath & GetRARFileName()
+        Dim winrarPath As String = Application.StartupPath & "\Tool\WinRAR.exe"
+        Dim tempTxtPath As String = Application.StartupPath & "\temp.txt"
+        Dim updateBatPath As String = Application.StartupPath & "\update.bat"
 
         Dim oldAppExe As String
-        oldAppExe = System.IO.File.ReadAllText(tempExePath).Trim()
+        oldAppExe = System.IO.File.ReadAllText(tempTxtPath).Trim()
         If Not oldAppExe.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then oldAppExe &= ".exe"
 
-        Dim softAppExe As String = Application.StartupPath & "\software.txt"
+        Dim softwareTxtPath As String = Application.StartupPath & "\software.txt"
         Dim newExe As String
-        newExe = System.IO.File.ReadAllText(softAppExe).Trim()
+        newExe = System.IO.File.ReadAllText(softwareTxtPath).Trim()
         If Not newExe.EndsWith(".exe") Then newExe &= ".exe"
         Try
             ' Build the batch script
             Dim updateScript As New System.Text.StringBuilder()
             updateScript.AppendLine("timeout /t 2")
             updateScript.AppendLine("cd /d """ & Application.StartupPath & """")
-            updateScript.AppendLine("""" & newExeName & """ x -o+ """ & winrarPathPath & """")
+            updateScript.AppendLine("""" & winrarPath & """ x -o+ """ & rarFilePath & """")
             updateScript.AppendLine("taskkill /f /im """ & oldAppExe & """")
             updateScript.AppendLine("del """ & oldAppExe & """")
             updateScript.AppendLine("rename """ & get_download_exe_name() & """ """ & oldAppExe & """")
             updateScript.AppendLine("start """" """ & oldAppExe & """")
             updateScript.AppendLine("del update.bat")
             ' Save and run the script
-            System.IO.File.WriteAllText(targetExePath, updateScript.ToString())
+            System.IO.File.WriteAllText(updateBatPath, updateScript.ToString())
 
             Dim updaterProcess As New ProcessStartInfo() With {
-            .FileName = targetExePath,
+            .FileName = updateBatPath,
             .WindowStyle = ProcessWindowStyle.Hidden,
             .CreateNoWindow = True,
             .UseShellExecute = False
