@@ -4,7 +4,7 @@ Imports System.Diagnostics
 Public Class frmRelease1
     Private Sub cmdFinish_Click(sender As Object, e As EventArgs) Handles cmdFinish.Click
         ' Paths
-        Dim rarFilePath As String = Application.StartupPath & GetRARFileName()
+        Dim rarFilePath As String = Application.StartupPath & GetRARFileName
         Dim winrarPath As String = Application.StartupPath & "\Tool\WinRAR.exe"
         Dim tempTxtPath As String = Application.StartupPath & "\temp.txt"
         Dim updateBatPath As String = Application.StartupPath & "\update.bat"
@@ -54,9 +54,8 @@ Public Class frmRelease1
             updateScript.AppendLine("    echo Old EXE not found >> log.txt")
             updateScript.AppendLine(")")
 
-            ' get_download_exe_name is called twice here and must return the same name both times.
-            updateScript.AppendLine("if exist """ & get_download_exe_name() & """ (")
-            updateScript.AppendLine("    rename """ & get_download_exe_name() & """ """ & oldAppExe & """")
+            updateScript.AppendLine("if exist """ & download_exe_name & """ (")
+            updateScript.AppendLine("    rename """ & download_exe_name & """ """ & oldAppExe & """")
             updateScript.AppendLine("    echo Renamed new EXE to target name >> log.txt")
             updateScript.AppendLine(") else (")
             updateScript.AppendLine("    echo New downloaded EXE not found >> log.txt")
@@ -127,7 +126,7 @@ Public Class frmRelease1
     Function old_code()
 
         ' Paths
-        Dim rarFilePath As String = Application.StartupPath & GetRARFileName()
+        Dim rarFilePath As String = Application.StartupPath & GetRARFileName
         Dim winrarPath As String = Application.StartupPath & "\Tool\WinRAR.exe"
         Dim tempTxtPath As String = Application.StartupPath & "\temp.txt"
         Dim updateBatPath As String = Application.StartupPath & "\update.bat"
@@ -148,7 +147,7 @@ Public Class frmRelease1
             updateScript.AppendLine("""" & winrarPath & """ x -o+ """ & rarFilePath & """")
             updateScript.AppendLine("taskkill /f /im """ & oldAppExe & """")
             updateScript.AppendLine("del """ & oldAppExe & """")
-            updateScript.AppendLine("rename """ & get_download_exe_name() & """ """ & oldAppExe & """")
+            updateScript.AppendLine("rename """ & download_exe_name & """ """ & oldAppExe & """")
             updateScript.AppendLine("start """" """ & oldAppExe & """")
             updateScript.AppendLine("del update.bat")
             ' Save and run the script
