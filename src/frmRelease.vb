@@ -19,7 +19,7 @@ Public Class frmRelease
     ''' </summary>
     Private Sub frmRelease_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Try
-            KillAllFiles()
+            KillAllProcesses()
             GetExtractFiles()
             GetProductName()
         Catch ex As Exception
@@ -28,7 +28,7 @@ Public Class frmRelease
         End Try
     End Sub
 
-    Private Sub KillAllFiles()
+    Private Sub KillAllProcesses()
         KillProcess("BusinessERP.exe")
         Dim RA As String = (Application.StartupPath & "\" & "temp.txt")
         Dim SR As StreamReader = New StreamReader(RA)
@@ -88,12 +88,12 @@ Public Class frmRelease
     Function GetProductName()
         Try
             Dim RA As String = (Application.StartupPath & "\" & "temp.txt")
-            Dim SR2 As StreamReader = New StreamReader(RA)
+            Dim SR As StreamReader = New StreamReader(RA)
             Dim Line As String
-            Do While (SR2.Peek <> -1)
-                Line += SR2.ReadLine()
+            Do While (SR.Peek <> -1)
+                Line += SR.ReadLine()
             Loop
-            SR2.Close()
+            SR.Close()
             Me.txtProductName.Text = Line
         Catch ex As Exception
 
@@ -106,7 +106,7 @@ Public Class frmRelease
         Dim ProductNameFileOldNewNameWithPath As String
 
 
-        Dim SR As New FileInfo(File)
+        Dim SF As New FileInfo(File)
 
         ' The name goes into a file name and a batch command, so path separators are refused. The
         ' exception skips the rename.
@@ -114,7 +114,7 @@ Public Class frmRelease
             Throw New ArgumentException("Invalid product name.")
         End If
 
-        Using sw As StreamWriter = SR.CreateText
+        Using sw As StreamWriter = SF.CreateText
             sw.WriteLine("@echo off")
             ProductNameFile = (txtProductName.Text + ".exe")
 
