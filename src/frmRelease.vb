@@ -77,8 +77,8 @@ Public Class frmRelease
             sw.WriteLine("""%~dp0\Tool\WinRAR.exe"" x -o+ " & str & " ""%~dp0\""")
 
         End Using
-        ' WaitForExit lets the extraction finish before Temp.bat is deleted and rewritten.
         Thread.Sleep(2000)
+        ' WaitForExit lets the extraction finish before Temp.bat is deleted and rewritten.
         Process.Start(Application.StartupPath & "\" & "Temp.bat").WaitForExit()
         Kill(Application.StartupPath & "\" & "Temp.bat")
         Err.Clear()
